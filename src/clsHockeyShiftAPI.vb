@@ -8,7 +8,8 @@ Imports Newtonsoft.Json.Linq
 ''' in LastError, LastErrorCode and LastHttpStatus for callers to show.
 ''' </summary>
 Public Class clsHockeyShiftAPI
-    Public Const BASE_URL As String = "https://stats.api.digitalshift.ca"
+    ' HOCKEYSHIFT_API_URL, when set, points the client at another server (such as a local stand-in).
+    Public Shared ReadOnly BASE_URL As String = If(Environment.GetEnvironmentVariable("HOCKEYSHIFT_API_URL"), "https://stats.api.digitalshift.ca")
 
     Public Property ApiKey As String = ""
     Public Property Ticket As String = ""
