@@ -534,8 +534,10 @@ Public Class diaSettings
         Settings.SeasonName = If(oSeason IsNot Nothing, oSeason.name, "")
         Settings.DivisionId = If(oDivision IsNot Nothing, oDivision.id.ToString, "")
         Settings.DivisionName = If(oDivision IsNot Nothing, oDivision.name, "")
-        Settings.GameId = sGameId
+        ' The description is looked up before GameId changes, so the saved one is reused only for
+        ' the same game.
         Settings.GameDescription = FindGameDescription(sGameId)
+        Settings.GameId = sGameId
         ' CInt is within range because the control allows only 1..3600.
         Settings.PollIntervalSeconds = CInt(nudPollInterval.Value)
         Settings.ExportFolder = txtExportFolder.Text.Trim

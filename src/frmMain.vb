@@ -667,7 +667,7 @@ Public Class frmMain
             Return ""
         End If
 
-        LOG("https://stats.api.digitalshift.ca/game/" & glob_ProgramSettings.GameId & "/summary", False)
+        LOG(clsHockeyShiftAPI.BASE_URL & "/game/" & glob_ProgramSettings.GameId & "/summary", False)
 
         ' Pull the game summary.
         Dim sJSON As String = String.Empty

@@ -8,13 +8,19 @@ Imports System.Reflection
 ''' </summary>
 Module TestHelpers
     Private Const ALL As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+    Public Const GOOD_KEY As String = "demo-key-1234"
 
     ''' <summary>A fresh LocalApplicationData (Mono reads $XDG_DATA_HOME), so each test starts on a first run.</summary>
     Function NewDataHome() As String
-        Dim sHome As String = Path.Combine(Path.GetTempPath(), "hs-test-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(sHome)
+        Dim sHome As String = NewTempFolder()
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", sHome)
         Return sHome
+    End Function
+
+    Function NewTempFolder() As String
+        Dim sFolder As String = Path.Combine(Path.GetTempPath(), "hs-test-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(sFolder)
+        Return sFolder
     End Function
 
     Function DataFolder(sHome As String) As String
@@ -46,32 +52,66 @@ Module TestHelpers
         Return f
     End Function
 
-    Function LogText(f As frmMain) As String
+    ''' <summary>Saves settings for a game as Settings OK would, and builds frmMain on them.</summary>
+    Function MainFormForGame(sGameId As String, Optional sExportFolder As String = "") As frmMain
+        Dim f As New frmMain()
+        With f.glob_ProgramSettings
+            .ApiKey = GOOD_KEY
+            .GameId = sGameId
+            .ExportFolder = sExportFolder
+        End With
+        f.SaveGlobProgramSettings()
+        Return NewMainForm()
+    End Function
+
+    Function LogText(f As Form) As String
         Return String.Join(vbLf, Member(Of ListBox)(f, "lstLogs").Items.Cast(Of Object)())
     End Function
 
     ''' <summary>
-    ''' Runs the action once a form of type T is open in a modal loop of this thread (a dialog or a
-    ''' MsgBox). Returns the timer, so a test can check that the form was seen.
+    ''' Runs the action once a form of type T (that match accepts) is open in a modal loop of this
+    ''' thread, as a dialog or a MsgBox is. Check afterwards says whether it was seen and rethrows
+    ''' what the action threw, after the form was closed.
     ''' </summary>
-    Function WhenOpen(Of T As Form)(action As Action(Of T), Optional match As Func(Of T, Boolean) = Nothing) As Timer
-        Dim tmr As New Timer With {.Interval = 50}
-        AddHandler tmr.Tick, Sub()
-                                 Dim frm As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso (match Is Nothing OrElse match(x)))
-                                 If frm Is Nothing Then Return
-                                 tmr.Stop()
-                                 tmr.Tag = frm
-                                 action(frm)
-                             End Sub
-        tmr.Start()
-        Return tmr
-    End Function
+    Class FormWatch(Of T As Form)
+        Private WithEvents tmr As New Timer With {.Interval = 50}
+        Private ReadOnly Action As Action(Of T)
+        Private ReadOnly Match As Func(Of T, Boolean)
+        Public Seen As T
+        Public Failure As Exception
 
-    ''' <summary>Closes the next message box with its default button; returns its timer.</summary>
-    Function CloseNextMessageBox() As Timer
-        Return WhenOpen(Of Form)(Sub(box)
-                                     If box.AcceptButton IsNot Nothing Then box.AcceptButton.PerformClick() Else box.Close()
-                                 End Sub, Function(x) x.GetType().Name = "MessageBoxForm")
+        Sub New(action As Action(Of T), Optional match As Func(Of T, Boolean) = Nothing)
+            Me.Action = action
+            Me.Match = match
+            tmr.Start()
+        End Sub
+
+        Private Sub tmr_Tick(sender As Object, e As EventArgs) Handles tmr.Tick
+            Dim frm As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso (Match Is Nothing OrElse Match(x)))
+            If frm Is Nothing Then Return
+            tmr.Stop()
+            Seen = frm
+            Try
+                Action(frm)
+            Catch ex As Exception
+                Failure = ex
+                frm.Close()
+            End Try
+        End Sub
+
+        Sub Check()
+            tmr.Stop()
+            If Failure IsNot Nothing Then Throw New Exception("In " & GetType(T).Name & ": " & Failure.Message, Failure)
+            Assert.True(Seen IsNot Nothing, GetType(T).Name & " was not shown")
+        End Sub
+    End Class
+
+    ''' <summary>Closes the next message box (Mono's MessageBoxForm) with its default button, after noting its text.</summary>
+    Function CloseNextMessageBox(Optional texts As List(Of String) = Nothing) As FormWatch(Of Form)
+        Return New FormWatch(Of Form)(Sub(box)
+                                          If texts IsNot Nothing Then texts.Add(box.Text & ": " & Member(Of String)(box, "msgbox_text"))
+                                          box.AcceptButton.PerformClick()
+                                      End Sub, Function(x) x.GetType().Name = "MessageBoxForm")
     End Function
 
     ''' <summary>The stats stand-in's data file, which the test command hands over to edit.</summary>
