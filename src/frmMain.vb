@@ -329,8 +329,10 @@ Public Class frmMain
     End Sub
 
     Private Sub HideToTray()
-        Me.Hide()
+        ' ShowInTaskbar is changed before Hide: changing it recreates the window, and under Mono the
+        ' new window is shown again.
         Me.ShowInTaskbar = False
+        Me.Hide()
         niTray.ShowBalloonTip(2000, "HockeyShift API",
                               "Still running in the system tray. Right-click the icon to open or exit.",
                               ToolTipIcon.Info)

@@ -18,7 +18,11 @@ Public Class SettingsDialogTests
         Dim f As frmMain = NewMainForm()
         Dim iShown As New List(Of Integer)
         ShowSettings(f, Sub(d)
-                            Ctl(Of TextBox)(d, "txtApiKey").Text = GOOD_KEY
+                            Dim txtApiKey As TextBox = Ctl(Of TextBox)(d, "txtApiKey")
+                            txtApiKey.Text = GOOD_KEY
+                            Assert.Equal("*"c, txtApiKey.PasswordChar)
+                            Ctl(Of CheckBox)(d, "chkShowKey").Checked = True
+                            Assert.Equal(ChrW(0), txtApiKey.PasswordChar)
                             Click(d, "btnLogin_Click")
                             Assert.StartsWith("Ticket OK", Ctl(Of Label)(d, "lblTicketStatus").Text)
                             Click(d, "btnLoadLeagues_Click")
