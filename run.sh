@@ -21,7 +21,7 @@ case "${1:-}" in
         cp stubs/StatsApi/data.json "$STATSAPI_DATA"
         mono stubs/StatsApi/bin/Debug/net48/StatsApi.exe "$port" "$STATSAPI_DATA" &
         stub=$!
-        trap 'kill $stub' EXIT
+        trap 'kill $stub 2> /dev/null || true' EXIT
         for _ in $(seq 50); do (echo > "/dev/tcp/127.0.0.1/$port") 2>/dev/null && break; sleep 0.2; done
         kill -0 $stub
         dotnet test tests
