@@ -1,6 +1,4 @@
 Public Class ApiTests
-    Private Const GOOD_KEY As String = "demo-key-1234"
-
     <Fact>
     Public Sub LoginWithAGoodKeyGetsATicketAndABadKeyTheServersError()
         Dim api As New clsHockeyShiftAPI With {.ApiKey = GOOD_KEY}
