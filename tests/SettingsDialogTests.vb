@@ -1,3 +1,5 @@
+Imports Newtonsoft.Json.Linq
+
 Public Class SettingsDialogTests
     Private Function Ctl(Of T As Control)(d As diaSettings, sName As String) As T
         Return Member(Of T)(d, sName)
@@ -11,13 +13,30 @@ Public Class SettingsDialogTests
         Return watch
     End Function
 
+    ''' <summary>Dates the stand-in's seasons so that only sHoldingId (or none) holds today, as the season pick rests on that, and puts the data back afterwards.</summary>
+    Private Sub WithSeasonsAroundToday(sHoldingId As String, body As Action)
+        Dim sOriginal As String = File.ReadAllText(StandInData())
+        Dim data As JObject = JObject.Parse(sOriginal)
+        For Each season As JToken In data("seasons")
+            Dim iStart As Integer = If(CStr(season("id")) = sHoldingId, -1, -400)
+            season("start_date") = Today.AddDays(iStart).ToString("yyyy-MM-dd")
+            season("end_date") = Today.AddDays(iStart + 2).ToString("yyyy-MM-dd")
+        Next
+        File.WriteAllText(StandInData(), data.ToString())
+        Try
+            body()
+        Finally
+            File.WriteAllText(StandInData(), sOriginal)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LoadsLeaguesSeasonsDivisionsAndGamesAndOkStoresThePicks()
         NewDataHome()
         Dim sExport As String = NewTempFolder()
         Dim f As frmMain = NewMainForm()
         Dim iShown As New List(Of Integer)
-        ShowSettings(f, Sub(d)
+        WithSeasonsAroundToday("202", Sub() ShowSettings(f, Sub(d)
                             Dim txtApiKey As TextBox = Ctl(Of TextBox)(d, "txtApiKey")
                             txtApiKey.Text = GOOD_KEY
                             Assert.Equal("*"c, txtApiKey.PasswordChar)
@@ -44,7 +63,7 @@ Public Class SettingsDialogTests
                             Ctl(Of NumericUpDown)(d, "nudPollInterval").Value = 7
                             Ctl(Of TextBox)(d, "txtExportFolder").Text = sExport
                             Click(d, "OK_Button_Click")
-                        End Sub)
+                        End Sub))
 
         Assert.Equal({1, 3}, iShown)
         Dim saved As New frmMain()
@@ -62,7 +81,7 @@ Public Class SettingsDialogTests
     <Fact>
     Public Sub SeasonPickKeepsTheOldOneElseTakesTheActiveOne()
         NewDataHome()
-        ShowSettings(NewMainForm(), Sub(d)
+        WithSeasonsAroundToday(Nothing, Sub() ShowSettings(NewMainForm(), Sub(d)
                                         Ctl(Of TextBox)(d, "txtApiKey").Text = GOOD_KEY
                                         Click(d, "btnLoadLeagues_Click")
                                         Dim cboSeasons As ComboBox = Ctl(Of ComboBox)(d, "cboSeasons")
@@ -75,7 +94,7 @@ Public Class SettingsDialogTests
                                         Click(d, "btnLoadSeasons_Click")
                                         Assert.StartsWith("[212] Summer 2025", cboSeasons.Text)
                                         Click(d, "Cancel_Button_Click")
-                                    End Sub)
+                                    End Sub))
     End Sub
 
     <Fact>

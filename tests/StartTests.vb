@@ -10,7 +10,7 @@ Public Class StartTests
 
         Dim sLaunchPad As String = Path.Combine(sHome, "ObraVia", "Launchpad")
         Directory.CreateDirectory(sLaunchPad)
-        For Each sContent As String In {"<clsProgramSettings><SoftwareWarrantyDate>2020-01-31</SoftwareWarrantyDate></clsProgramSettings>",
+        For Each sContent As String In {"<clsProgramSettings><SoftwareWarrantyDate>" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "</SoftwareWarrantyDate></clsProgramSettings>",
                                         "<clsProgramSettings><SoftwareWarrantyDate>not a date</SoftwareWarrantyDate></clsProgramSettings>",
                                         "<clsProgramSettings />"}
             File.WriteAllText(Path.Combine(sLaunchPad, "ProgramSettings.pgm"), sContent)
