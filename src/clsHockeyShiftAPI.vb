@@ -53,6 +53,7 @@ Public Class clsHockeyShiftAPI
         iStatus = 0
         sResponse = ""
         LastErrorCode = ""
+        LastHttpStatus = 0
 
         Try
             SetupTLS()

@@ -430,6 +430,7 @@ Public Class frmMain
                 sReader.Dispose()
 
             Catch ex As Exception
+                If Not sReader Is Nothing Then sReader.Close()
                 If Not ex.Message Is Nothing Then
                     LOG("Error Deserializing Settings: " & ex.Message.ToString, True)
                 Else
