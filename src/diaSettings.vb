@@ -190,12 +190,12 @@ Public Class diaSettings
         ' Failed or empty responses returned earlier, so the previous list is kept in those cases.
         myLeagues.Clear()
         cboLeagues.Items.Clear()
-        For Each Category As clsLeagues_HockeyShift.League In oLeagues.leagues
+        For Each League As clsLeagues_HockeyShift.League In oLeagues.leagues
             ' Null entries are skipped in both the list and the combo, so their indexes stay
             ' aligned.
-            If Category IsNot Nothing Then
-                myLeagues.Add(Category)
-                cboLeagues.Items.Add(Category.ToString)
+            If League IsNot Nothing Then
+                myLeagues.Add(League)
+                cboLeagues.Items.Add(League.ToString)
             End If
         Next
 

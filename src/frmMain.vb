@@ -237,9 +237,9 @@ Public Class frmMain
         ' The dialog receives glob_ProgramSettings and myAPI themselves. ApplySettingsToAPI runs
         ' on Cancel as well, so the API always matches what the settings object holds after the
         ' dialog.
-        Dim sly As New diaSettings With {.Settings = glob_ProgramSettings, .API = myAPI}
-        Dim res As DialogResult = sly.ShowDialog(Me)
-        sly.Dispose()
+        Dim dlgSettings As New diaSettings With {.Settings = glob_ProgramSettings, .API = myAPI}
+        Dim res As DialogResult = dlgSettings.ShowDialog(Me)
+        dlgSettings.Dispose()
 
         If res = DialogResult.OK Then
             ApplySettingsToAPI()
