@@ -432,7 +432,7 @@ Public Class frmMain
             Catch ex As Exception
                 If Not sReader Is Nothing Then sReader.Close()
                 If Not ex.Message Is Nothing Then
-                    LOG("Error Deserializing Settings: " & ex.Message.ToString, True)
+                    LOG("Error Deserializing Settings: " & ex.Message, True)
                 Else
                     LOG("Error Deserializing Settings: ", True)
                 End If
@@ -803,7 +803,7 @@ Public Class frmMain
                                       If args.CurrentObject Is args.ErrorContext.OriginalObject Then
                                           alParseErrors.Add(args.ErrorContext.Path)
                                       End If
-                                      args.ErrorContext.[Handled] = True
+                                      args.ErrorContext.Handled = True
                                   End Sub
 
         ' Map the JSON onto the Root contract class
@@ -832,7 +832,7 @@ Public Class frmMain
         ' (a changed score, an updated stats payload) trigger a new XML
         ' export. The poll payload also carries every 'ticket' rotation,
         ' which would otherwise write a new file on each round trip.
-        Dim sSummaryToCheck As String = jGameSummary.ToString(Newtonsoft.Json.Formatting.None, New JsonConverter() {})
+        Dim sSummaryToCheck As String = jGameSummary.ToString(Newtonsoft.Json.Formatting.None)
 
         ' The baseline is the compact summary node only, so changes elsewhere in the response
         ' never trigger an export. sLastProcessedJSON is emptied on start, on Settings OK and on a
@@ -974,8 +974,6 @@ Public Class frmMain
                                                ByRef exportXML As Export_HockeyShift_xml) As Boolean
 
 
-        Dim bSuccess As Boolean = True
-
         Try
             If gameSummary IsNot Nothing AndAlso gameSummary.summary IsNot Nothing Then
 
@@ -1011,7 +1009,7 @@ Public Class frmMain
             Return False
         End Try
 
-        Return bSuccess
+        Return True
 
     End Function
 
@@ -1383,7 +1381,7 @@ Public Class frmMain
     End Function
 
     ' HELPER Translate the boolean to 01 for schema
-    Private Function BoolTo01(ByVal b As System.Nullable(Of Boolean)) As String
+    Private Function BoolTo01(ByVal b As Boolean?) As String
         ' A null value collapses to 0.
 
         If b.HasValue AndAlso b.Value Then
